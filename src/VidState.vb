@@ -1,0 +1,5 @@
+Public Enum VidState
+    Stoped
+    Playing
+    Paused
+End Enum
