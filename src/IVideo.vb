@@ -20,6 +20,7 @@ Public Class IVideo
     Public Sleep As Integer = 250
     Public Function Play(ByVal OutStream As NetStream, ByVal FileName As String) As IVideo
         pStream = OutStream.pStream
+        File = FileName
         If System.IO.File.Exists(FileName) Then
             Try
                 ' If the open fails, FileStream stays Nothing, so no streaming thread starts.

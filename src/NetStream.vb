@@ -66,6 +66,7 @@ Public Class NetStream
     End Function
     Public Function StreamVideo(ByVal FileName As String) As IVideo
         Dim FHandel As New IVideo
+        FHandel.Play(Me, FileName)
         Return FHandel
     End Function
     Public Function ChangeTitle(ByVal title As String, ByVal Pswd As String)

@@ -1,0 +1,79 @@
+Imports System.Net
+Imports System.Net.Sockets
+Imports System.Text
+Imports System.Threading
+
+''' <summary>
+''' Plays the streaming server on loopback: takes one source, answers its password line with
+''' "OK2" and CR, and keeps every byte that follows.
+''' </summary>
+Public Class FakeServer
+    Implements IDisposable
+    Private Listener As New TcpListener(IPAddress.Loopback, 0)
+    Private Client As TcpClient
+    Private Data As New List(Of Byte)
+    Public Password As String
+
+    Public Sub New()
+        Listener.Start()
+        Dim t As New Thread(AddressOf Serve)
+        t.IsBackground = True
+        t.Start()
+    End Sub
+
+    Public ReadOnly Property Port As Integer
+        Get
+            Return CType(Listener.LocalEndpoint, IPEndPoint).Port
+        End Get
+    End Property
+
+    Private Sub Serve()
+        Try
+            Client = Listener.AcceptTcpClient()
+            Dim s As NetworkStream = Client.GetStream()
+            Dim line As New StringBuilder
+            Do Until line.ToString.EndsWith(vbCrLf)
+                line.Append(ChrW(s.ReadByte()))
+            Loop
+            Password = line.ToString.TrimEnd()
+            s.Write(Encoding.ASCII.GetBytes("OK2" & vbCr), 0, 4)
+            Dim buf(65535) As Byte
+            Dim n As Integer = s.Read(buf, 0, buf.Length)
+            Do While n > 0
+                SyncLock Data
+                    Data.AddRange(buf.Take(n))
+                End SyncLock
+                n = s.Read(buf, 0, buf.Length)
+            Loop
+        Catch
+        End Try
+    End Sub
+
+    ''' <summary>What the source sent after its password line, once it has held still a while.</summary>
+    Public Function Received(Optional ByVal quiet As Integer = 300) As Byte()
+        Dim last As Integer = -1
+        Do
+            Thread.Sleep(quiet)
+            SyncLock Data
+                If Data.Count = last Then Return Data.ToArray()
+                last = Data.Count
+            End SyncLock
+        Loop
+    End Function
+
+    Public Function Text(Optional ByVal quiet As Integer = 300) As String
+        Return Encoding.ASCII.GetString(Received(quiet))
+    End Function
+
+    Public Shared Function FreePort() As Integer
+        Dim l As New TcpListener(IPAddress.Loopback, 0)
+        l.Start()
+        FreePort = CType(l.LocalEndpoint, IPEndPoint).Port
+        l.Stop()
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Listener.Stop()
+        If Client IsNot Nothing Then Client.Close()
+    End Sub
+End Class

@@ -1,0 +1,96 @@
+Imports System.IO
+Imports System.Text
+Imports System.Threading
+
+Public Class StreamTests
+    Private Shared Function MakeFile(ByVal name As String, ByVal size As Integer) As String
+        Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), name)
+        File.WriteAllBytes(path, Enumerable.Range(0, size).Select(Function(i) CByte(i Mod 251)).ToArray())
+        Return path
+    End Function
+
+    <Fact>
+    Public Sub ConnectSendsPasswordAndHeaderOrReportsNoHost()
+        Dim form As New VideoMixer
+        form.Show()
+        Using server As New FakeServer
+            form.RemotePort.Text = CStr(server.Port)
+            form.TStreamName.Text = "My Channel"
+            form.BConnect.PerformClick()
+            Assert.Equal("Connection Successfull", form.LStatus.Text)
+            Assert.Equal("changeme", server.Password)
+            Assert.Equal("icy-name:My Channel" & vbCrLf & "icy-genre:(Genre)" & vbCrLf & "icy-pub:0" & vbCrLf &
+                         "icy-br:0" & vbCrLf & "icy-url:(Url)" & vbCrLf & "icy-irc:(Irc)" & vbCrLf &
+                         "icy-icq:(Ica)" & vbCrLf & "icy-aim:(Aim)" & vbCrLf & "icy-metadata:1" & vbCrLf &
+                         "content-type:video/nsv" & vbCrLf & vbCrLf & vbCrLf & vbCrLf, server.Text())
+        End Using
+
+        ' Nothing listening: the status says so, no header is attempted and the exception is logged.
+        Dim refused As New VideoMixer
+        refused.Show()
+        refused.RemotePort.Text = CStr(FakeServer.FreePort())
+        If File.Exists("Errorlog.txt") Then File.Delete("Errorlog.txt")
+        refused.BConnect.PerformClick()
+        Assert.Equal("Message: Could not Connect to Remote Host", refused.LStatus.Text)
+        Assert.Equal(refused.LStatus.Text, refused.VidError.GetError(refused.LStatus))
+        Assert.Contains("SocketException", File.ReadAllText("Errorlog.txt"))
+        form.Close()
+        refused.Close()
+    End Sub
+
+    <Fact>
+    Public Sub RowStreamsTitleFillerMarkerAndWholeChunksThenEnds()
+        Dim path As String = MakeFile("two chunks.nsv", 25000)
+        Dim list As New TitleList
+        Using server As New FakeServer
+            list.RemoteServer.OpenConnection("127.0.0.1", server.Port, "pa ss")
+            list.AddItem("x", "BufferSize=`10000` Interval=`10` FileName=`" & path & "`")
+            Dim row As Object = list.List.Items(0)
+            row.VidPlay()
+            Assert.Equal(1, list.State)
+            Dim deadline As Date = Now.AddSeconds(10)
+            Do While list.State = 1 AndAlso Now < deadline
+                Thread.Sleep(20)
+            Loop
+            Assert.Equal(0, list.State)
+            Dim expected As New List(Of Byte)
+            expected.AddRange(New Byte(9) {})
+            expected.AddRange(Encoding.ASCII.GetBytes("GET /admin.cgi?pass=pa%20ss&mode=updinfo&song=" &
+                Uri.EscapeDataString(path).Replace(".nsv", "") & " HTTP/1.1" & vbCrLf & "User-agent:Mozilla" & vbCrLf & vbCrLf))
+            expected.AddRange(Encoding.ASCII.GetBytes("   |  -=NSVM VideoMixer=-  |   Stream    |   "))
+            expected.AddRange(File.ReadAllBytes(path).Take(20000))
+            Assert.Equal(expected.ToArray(), server.Received())
+        End Using
+        list.ShutDown()
+    End Sub
+
+    <Fact>
+    Public Sub PlayErrorsReachTheStatus()
+        Dim form As New VideoMixer
+        form.Show()
+        form.TitleList1.AddItem("x", "FileName=`/no/such/clip.nsv`")
+        form.TitleList1.List.Items(0).VidPlay()
+        Assert.Equal("Message: Error Processing Stream From File  /no/such/clip.nsv Reason: File Does Not Exist", form.LStatus.Text)
+
+        Dim path As String = MakeFile("unconnected.nsv", 25000)
+        form.TitleList1.AddItem("x", "FileName=`" & path & "`")
+        form.TitleList1.List.Items(1).VidPlay()
+        Assert.Equal("Message: Error Processing Stream From File  " & path & " Reason: Not Connected to Remote Host", form.LStatus.Text)
+        form.Close()
+    End Sub
+
+    <Fact>
+    Public Sub StreamVideoPlaysTheGivenFile()
+        Dim path As String = MakeFile("direct.nsv", 25000)
+        Dim net As New NetStream
+        Using server As New FakeServer
+            net.OpenConnection("127.0.0.1", server.Port, "changeme")
+            Dim video As IVideo = net.StreamVideo(path)
+            Assert.Equal(path, video.File)
+            Assert.Equal(VidState.Playing, video.State)
+            Dim marker As String = "   |  -=NSVM VideoMixer=-  |   Stream    |   "
+            Assert.Equal(marker.Length + 20000, server.Received(800).Length)
+        End Using
+        net.Dispose()
+    End Sub
+End Class
