@@ -61,6 +61,14 @@ Public Class FakeServer
         Loop
     End Function
 
+    Public ReadOnly Property Count As Integer
+        Get
+            SyncLock Data
+                Return Data.Count
+            End SyncLock
+        End Get
+    End Property
+
     Public Function Text(Optional ByVal quiet As Integer = 300) As String
         Return Encoding.ASCII.GetString(Received(quiet))
     End Function

@@ -68,6 +68,7 @@ Public Class StreamTests
     Public Sub PlayErrorsReachTheStatus()
         Dim form As New VideoMixer
         form.Show()
+        If File.Exists("Errorlog.txt") Then File.Delete("Errorlog.txt")
         form.TitleList1.AddItem("x", "FileName=`/no/such/clip.nsv`")
         form.TitleList1.List.Items(0).VidPlay()
         Assert.Equal("Message: Error Processing Stream From File  /no/such/clip.nsv Reason: File Does Not Exist", form.LStatus.Text)
@@ -76,6 +77,7 @@ Public Class StreamTests
         form.TitleList1.AddItem("x", "FileName=`" & path & "`")
         form.TitleList1.List.Items(1).VidPlay()
         Assert.Equal("Message: Error Processing Stream From File  " & path & " Reason: Not Connected to Remote Host", form.LStatus.Text)
+        Assert.False(File.Exists("Errorlog.txt"))
         form.Close()
     End Sub
 
