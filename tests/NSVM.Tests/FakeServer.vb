@@ -73,6 +73,13 @@ Public Class FakeServer
         Return Encoding.ASCII.GetString(Received(quiet))
     End Function
 
+    ''' <summary>A file of the given size in the temporary folder, its bytes counting up.</summary>
+    Public Shared Function MakeFile(ByVal name As String, ByVal size As Integer) As String
+        Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), name)
+        IO.File.WriteAllBytes(path, Enumerable.Range(0, size).Select(Function(i) CByte(i Mod 251)).ToArray())
+        Return path
+    End Function
+
     Public Shared Function FreePort() As Integer
         Dim l As New TcpListener(IPAddress.Loopback, 0)
         l.Start()

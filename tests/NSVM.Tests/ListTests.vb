@@ -3,12 +3,6 @@ Imports System.Reflection
 Imports System.Threading
 
 Public Class ListTests
-    Private Shared Function MakeFile(ByVal name As String, ByVal size As Integer) As String
-        Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), name)
-        File.WriteAllBytes(path, New Byte(size - 1) {})
-        Return path
-    End Function
-
     ''' <summary>The row's own video, which the row keeps private.</summary>
     Private Shared Function VidOf(ByVal row As Object) As IVideo
         Return row.GetType().GetProperty("vid", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(row)
@@ -49,7 +43,7 @@ Public Class ListTests
 
     <Fact>
     Public Sub PlayPausesTheOtherPauseHoldsPlayResumesStopEnds()
-        Dim path As String = MakeFile("long.nsv", 400000), other As String = MakeFile("other.nsv", 400000)
+        Dim path As String = FakeServer.MakeFile("long.nsv", 400000), other As String = FakeServer.MakeFile("other.nsv", 400000)
         Dim list As New TitleList
         Using server As New FakeServer
             list.RemoteServer.OpenConnection("127.0.0.1", server.Port, "changeme")
@@ -85,7 +79,7 @@ Public Class ListTests
 
     <Fact>
     Public Sub PlayNextWrapsAndPassesOverUncheckedRows()
-        Dim path As String = MakeFile("short.nsv", 25000)
+        Dim path As String = FakeServer.MakeFile("short.nsv", 25000)
         Dim list As New TitleList
         Dim messages As New List(Of String)
         AddHandler list.RemoteMessage, Sub(m) messages.Add(m)
@@ -106,8 +100,8 @@ Public Class ListTests
 
     <Fact>
     Public Sub CommercialsPlayInTurnAndHandBack()
-        Dim main As String = MakeFile("main.nsv", 400000)
-        Dim advert As String = MakeFile("advert.nsv", 25000)
+        Dim main As String = FakeServer.MakeFile("main.nsv", 400000)
+        Dim advert As String = FakeServer.MakeFile("advert.nsv", 25000)
         Dim list As New TitleList
         Dim messages As New List(Of String)
         AddHandler list.RemoteMessage, Sub(m) messages.Add(m)
@@ -175,7 +169,7 @@ Public Class ListTests
 
     <Fact>
     Public Sub ClosingStopsRowsAndKeepsSettings()
-        Dim path As String = MakeFile("closing.nsv", 400000)
+        Dim path As String = FakeServer.MakeFile("closing.nsv", 400000)
         Try
             Dim form As New VideoMixer
             form.Show()

@@ -3,12 +3,6 @@ Imports System.Text
 Imports System.Threading
 
 Public Class StreamTests
-    Private Shared Function MakeFile(ByVal name As String, ByVal size As Integer) As String
-        Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), name)
-        File.WriteAllBytes(path, Enumerable.Range(0, size).Select(Function(i) CByte(i Mod 251)).ToArray())
-        Return path
-    End Function
-
     <Fact>
     Public Sub ConnectSendsPasswordAndHeaderOrReportsNoHost()
         Dim form As New VideoMixer
@@ -40,7 +34,7 @@ Public Class StreamTests
 
     <Fact>
     Public Sub RowStreamsTitleFillerMarkerAndWholeChunksThenEnds()
-        Dim path As String = MakeFile("two chunks.nsv", 25000)
+        Dim path As String = FakeServer.MakeFile("two chunks.nsv", 25000)
         Dim list As New TitleList
         Using server As New FakeServer
             list.RemoteServer.OpenConnection("127.0.0.1", server.Port, "pa ss")
@@ -73,7 +67,7 @@ Public Class StreamTests
         form.TitleList1.List.Items(0).VidPlay()
         Assert.Equal("Message: Error Processing Stream From File  /no/such/clip.nsv Reason: File Does Not Exist", form.LStatus.Text)
 
-        Dim path As String = MakeFile("unconnected.nsv", 25000)
+        Dim path As String = FakeServer.MakeFile("unconnected.nsv", 25000)
         form.TitleList1.AddItem("x", "FileName=`" & path & "`")
         form.TitleList1.List.Items(1).VidPlay()
         Assert.Equal("Message: Error Processing Stream From File  " & path & " Reason: Not Connected to Remote Host", form.LStatus.Text)
@@ -83,7 +77,7 @@ Public Class StreamTests
 
     <Fact>
     Public Sub StreamVideoPlaysTheGivenFile()
-        Dim path As String = MakeFile("direct.nsv", 25000)
+        Dim path As String = FakeServer.MakeFile("direct.nsv", 25000)
         Dim net As New NetStream
         Using server As New FakeServer
             net.OpenConnection("127.0.0.1", server.Port, "changeme")
