@@ -10,12 +10,15 @@ Public Class StreamTests
         Using server As New FakeServer
             form.RemotePort.Text = CStr(server.Port)
             form.TStreamName.Text = "My Channel"
+            form.TBitRate.Text = "96 kbps"
+            form.TGenre.Text = "Comedy"
+            form.CPublic.Checked = True
             form.BConnect.PerformClick()
             Assert.Equal("Connection Successfull", form.LStatus.Text)
             Assert.Equal("changeme", server.Password)
-            Assert.Equal("icy-name:My Channel" & vbCrLf & "icy-genre:(Genre)" & vbCrLf & "icy-pub:0" & vbCrLf &
-                         "icy-br:0" & vbCrLf & "icy-url:(Url)" & vbCrLf & "icy-irc:(Irc)" & vbCrLf &
-                         "icy-icq:(Ica)" & vbCrLf & "icy-aim:(Aim)" & vbCrLf & "icy-metadata:1" & vbCrLf &
+            Assert.Equal("icy-name:My Channel" & vbCrLf & "icy-genre:Comedy" & vbCrLf & "icy-pub:-1" & vbCrLf &
+                         "icy-br:96" & vbCrLf & "icy-url:" & form.TUrl.Text & vbCrLf & "icy-irc:" & form.TIrc.Text & vbCrLf &
+                         "icy-icq:" & form.TIca.Text & vbCrLf & "icy-aim:" & form.TAim.Text & vbCrLf & "icy-metadata:1" & vbCrLf &
                          "content-type:video/nsv" & vbCrLf & vbCrLf & vbCrLf & vbCrLf, server.Text())
         End Using
 
@@ -30,6 +33,7 @@ Public Class StreamTests
         Assert.Contains("SocketException", File.ReadAllText("Errorlog.txt"))
         form.Close()
         refused.Close()
+        DeleteSetting("VideoMixer")
     End Sub
 
     <Fact>
