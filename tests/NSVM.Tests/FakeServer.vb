@@ -80,6 +80,14 @@ Public Class FakeServer
         Return path
     End Function
 
+    ''' <summary>Waits up to ten seconds for done to hold.</summary>
+    Public Shared Sub WaitUntil(ByVal done As Func(Of Boolean))
+        Dim deadline As Date = Now.AddSeconds(10)
+        Do Until done() OrElse Now > deadline
+            Thread.Sleep(20)
+        Loop
+    End Sub
+
     Public Shared Function FreePort() As Integer
         Dim l As New TcpListener(IPAddress.Loopback, 0)
         l.Start()

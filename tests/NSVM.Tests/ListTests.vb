@@ -8,13 +8,6 @@ Public Class ListTests
         Return row.GetType().GetProperty("vid", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(row)
     End Function
 
-    Private Shared Sub WaitUntil(ByVal done As Func(Of Boolean))
-        Dim deadline As Date = Now.AddSeconds(10)
-        Do Until done() OrElse Now > deadline
-            Thread.Sleep(20)
-        Loop
-    End Sub
-
     <Fact>
     Public Sub RowControlsSetLabelsAndPacingAndDeleteTakesFirstChecked()
         Dim form As New VideoMixer
@@ -64,7 +57,7 @@ Public Class ListTests
             Assert.Equal(held, server.Count)
             b.VidPlay()
             Assert.Equal(VidState.Playing, VidOf(b).State)
-            WaitUntil(Function() server.Count > held)
+            FakeServer.WaitUntil(Function() server.Count > held)
             Assert.True(server.Count > held)
 
             b.VidStop()
@@ -91,7 +84,7 @@ Public Class ListTests
             list.AddItem("x", "Checked=`True` BufferSize=`10000` Interval=`10` FileName=`" & path & "`")
             list.AddItem("x", "Checked=`False` FileName=`/no/skipped.nsv`")
             list.List.Items(1).VidPlay()
-            WaitUntil(Function() messages.Count > 1)
+            FakeServer.WaitUntil(Function() messages.Count > 1)
             Thread.Sleep(200)
             Assert.Equal({"Connection Successfull", "Message: Error Processing Stream From File  /no/first.nsv Reason: File Does Not Exist"}, messages)
         End Using
@@ -123,7 +116,7 @@ Public Class ListTests
             show.VidPlay()
             list.PlayCheckedComercialObj()
             Assert.Equal(VidState.Paused, VidOf(show).State)
-            WaitUntil(Function() VidOf(show).State = VidState.Playing)
+            FakeServer.WaitUntil(Function() VidOf(show).State = VidState.Playing)
             Assert.Equal(VidState.Playing, VidOf(show).State)
             Assert.Equal(VidState.Stoped, VidOf(list.List.Items(1)).State)
         End Using

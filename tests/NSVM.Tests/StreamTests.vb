@@ -46,10 +46,7 @@ Public Class StreamTests
             Dim row As Object = list.List.Items(0)
             row.VidPlay()
             Assert.Equal(1, list.State)
-            Dim deadline As Date = Now.AddSeconds(10)
-            Do While list.State = 1 AndAlso Now < deadline
-                Thread.Sleep(20)
-            Loop
+            FakeServer.WaitUntil(Function() list.State <> 1)
             Assert.Equal(0, list.State)
             Dim expected As New List(Of Byte)
             expected.AddRange(New Byte(9) {})
