@@ -259,6 +259,10 @@ Public Class TitleList
         ''' wrapping. With 3 rows, the end of row 2 gives nextIndex 3, which wraps to 0.
         ''' </summary>
         Private Sub vid_VideoEnded() Handles vid.VideoEnded
+            If Parent.InvokeRequired Then
+                Parent.BeginInvoke(New MethodInvoker(AddressOf vid_VideoEnded))
+                Exit Sub
+            End If
             UpdateBuffer()
             Parent.State = 0
             If Comercial.Checked = True AndAlso Prevous IsNot Nothing Then

@@ -80,10 +80,11 @@ Public Class FakeServer
         Return path
     End Function
 
-    ''' <summary>Waits up to ten seconds for done to hold.</summary>
+    ''' <summary>Waits up to ten seconds for done to hold, handling the form's messages meanwhile.</summary>
     Public Shared Sub WaitUntil(ByVal done As Func(Of Boolean))
         Dim deadline As Date = Now.AddSeconds(10)
         Do Until done() OrElse Now > deadline
+            Application.DoEvents()
             Thread.Sleep(20)
         Loop
     End Sub

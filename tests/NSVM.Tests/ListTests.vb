@@ -73,7 +73,9 @@ Public Class ListTests
     <Fact>
     Public Sub PlayNextWrapsAndPassesOverUncheckedRows()
         Dim path As String = FakeServer.MakeFile("short.nsv", 25000)
-        Dim list As New TitleList
+        Dim form As New VideoMixer
+        form.Show()
+        Dim list As TitleList = form.TitleList1
         Dim messages As New List(Of String)
         AddHandler list.RemoteMessage, Sub(m) messages.Add(m)
         Using server As New FakeServer
@@ -88,7 +90,7 @@ Public Class ListTests
             Thread.Sleep(200)
             Assert.Equal({"Connection Successfull", "Message: Error Processing Stream From File  /no/first.nsv Reason: File Does Not Exist"}, messages)
         End Using
-        list.ShutDown()
+        form.Close()
     End Sub
 
     <Fact>
