@@ -12,6 +12,7 @@ Public Class IVideo
     Private FileStream As BinaryReader
     Private pStream As System.Net.Sockets.NetworkStream
     Private MyThread As Thread
+    Private Server As NetStream
     ''' <summary>
     ''' Pacing is one BufferSize chunk per Sleep milliseconds. For example, 10000 bytes every 250 ms
     ''' gives at most 40000 bytes/s (320 kbit/s).
@@ -20,15 +21,19 @@ Public Class IVideo
     Public Sleep As Integer = 250
     Public Function Play(ByVal OutStream As NetStream, ByVal FileName As String) As IVideo
         pStream = OutStream.pStream
+        Server = OutStream
         File = FileName
         If System.IO.File.Exists(FileName) Then
             Try
-                ' If the open fails, FileStream stays Nothing, so no streaming thread starts.
-                FileStream = New BinaryReader(System.IO.File.Open(FileName, FileMode.Open))
+                ' If the open fails, the error is reported and no streaming thread starts.
+                FileStream = New BinaryReader(System.IO.File.Open(FileName, FileMode.Open, FileAccess.Read))
             Catch e As Exception
+                OutStream.StreamError(e, Me, "File Could Not Be Opened")
+                Exit Function
             End Try
         Else
             OutStream.StreamError(Nothing, Me, "File Does Not Exist")
+            Exit Function
         End If
         If Not FileStream Is Nothing Then
             If Not pStream Is Nothing Then
@@ -46,12 +51,14 @@ Public Class IVideo
                     Exit Function
                 End If
                 OutStream.StreamError(Nothing, Me, "Stream not Writable")
+            Else
+                OutStream.StreamError(Nothing, Me, "Not Connected to Remote Host")
             End If
-            OutStream.StreamError(Nothing, Me, "Not Connected to Remote Host")
+            FileStream.Close()
         End If
     End Function
     Public Function Pause()
-        If MyThread Is Nothing Then Exit Function
+        If MyThread Is Nothing OrElse Not MyThread.IsAlive Then Exit Function
         MyThread.Suspend()
         State = VidState.Paused
     End Function
@@ -73,15 +80,23 @@ Public Class IVideo
     Private Sub Stream()
         TotalBytes = FileStream.BaseStream.Length
         CurrentPos = FileStream.BaseStream.Position
-        ' Only full chunks are sent, and the loop stops once a full chunk would reach the end. For
-        ' example, a 25000-byte file sends two 10000-byte chunks.
-        Do Until FileStream.BaseStream.Position + Me.BufferSize >= FileStream.BaseStream.Length
+        ' The file is sent in BufferSize chunks to its end. For example, a 25000-byte file sends two
+        ' 10000-byte chunks and one of 5000.
+        Do Until FileStream.BaseStream.Position >= FileStream.BaseStream.Length
             Try
-                pStream.Write(FileStream.ReadBytes(BufferSize), 0, BufferSize)
+                Dim Chunk() As Byte = FileStream.ReadBytes(BufferSize)
+                pStream.Write(Chunk, 0, Chunk.Length)
                 ' Refresh and VideoEnded fire on the streaming thread, not the UI thread.
                 RaiseEvent Refresh()
                 Thread.CurrentThread.Sleep(Sleep)
                 CurrentPos += BufferSize
+            Catch e As IOException
+                ' The connection is lost: it is reported, and the video stops without the end that
+                ' would hand on to the next row.
+                State = VidState.Stoped
+                FileStream.Close()
+                Server.StreamError(e, Me, "Connection Lost")
+                Exit Sub
             Catch
             End Try
         Loop

@@ -5,7 +5,7 @@ Imports System.Text
 
 ''' <summary>
 ''' Starts a background thread on construction that polls the connection once a second. Dispose
-''' aborts that thread.
+''' aborts that thread and closes the connection.
 ''' </summary>
 Public Class NetStream
     Implements IDisposable
@@ -46,6 +46,7 @@ Public Class NetStream
             pStream = Connection.GetStream
             Return pStream
         Catch e As Exception
+            If Connection IsNot Nothing Then Connection.Close()
             StreamError(e, Nothing, "Could not Connect to Remote Host")
         End Try
     End Function
@@ -54,7 +55,7 @@ Public Class NetStream
     ''' so they must come after the last field.
     ''' </summary>
     Public Function StreamHeader(ByVal streamname As String, ByVal genre As String, ByVal pub As Long, ByVal Bitrate As String, ByVal url As String, ByVal irc As String, ByVal icq As String, ByVal aim As String) As Boolean
-        If Not pStream.CanWrite Then Return False
+        If pStream Is Nothing OrElse Not pStream.CanWrite Then Return False
         Dim hbyte() As Byte = System.Text.ASCIIEncoding.ASCII.GetBytes("icy-name:" & streamname & vbCrLf & _
         "icy-genre:" & genre & vbCrLf & "icy-pub:" & pub & vbCrLf & "icy-br:" & _
         Bitrate & vbCrLf & "icy-url:" & url & vbCrLf & "icy-irc:" & irc & vbCrLf & _
@@ -75,10 +76,13 @@ Public Class NetStream
             Return False
         Else
             ' The password and title are URL-escaped, and a null value counts as empty. ".nsv" is
-            ' removed from the already escaped title.
+            ' removed from the already escaped title. The request goes on a connection of its own to
+            ' the server's base port, one below the source port, so it does not enter the stream.
             Dim CmdByte() As Byte = System.Text.ASCIIEncoding.ASCII.GetBytes("GET /admin.cgi?pass=" & Uri.EscapeDataString(If(Pswd, "")) & "&mode=updinfo&song=" & Replace(Uri.EscapeDataString(If(title, "")), ".nsv", "") & " HTTP/1.1" & vbCrLf & "User-agent:Mozilla" & vbCrLf & vbCrLf)
             Try
-                pStream.Write(CmdByte, 0, CmdByte.Length)
+                Using Admin As New TcpClient(Host, Port - 1)
+                    Admin.GetStream.Write(CmdByte, 0, CmdByte.Length)
+                End Using
                 Return True
             Catch e As Exception
                 RaiseEvent ExceptionError(e)
@@ -112,8 +116,8 @@ Public Class NetStream
             If pStream.DataAvailable Then
                 ' New Byte(1024) holds 1025 bytes.
                 Dim rdbyte() As Byte = New Byte(1024) {}
-                pStream.Read(rdbyte, 0, rdbyte.Length)
-                RaiseEvent ConnectionChanged(System.Text.ASCIIEncoding.ASCII.GetString(rdbyte))
+                Dim Count As Integer = pStream.Read(rdbyte, 0, rdbyte.Length)
+                RaiseEvent ConnectionChanged(System.Text.ASCIIEncoding.ASCII.GetString(rdbyte, 0, Count))
             End If
 OverChecking:
             Thread.CurrentThread.Sleep(1000)
@@ -125,6 +129,7 @@ OverChecking:
     End Sub
     Public Sub Dispose() Implements IDisposable.Dispose
         ConThread.Abort()
+        If Connection IsNot Nothing Then Connection.Close()
     End Sub
     ''' <summary>
     ''' e is Nothing when called from IVideo, so handlers must allow that.

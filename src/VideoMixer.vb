@@ -47,7 +47,9 @@ Public Class VideoMixer
 
     Private Sub BConnect_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BConnect.Click
         ' OpenConnection returns Nothing when it fails, and then no stream header is sent.
-        If Not (TitleList1.RemoteServer.OpenConnection(RemoteIPAddress.Text, CInt(RemotePort.Text), RemotePswd.Text) Is Nothing) Then
+        If Not IsNumeric(RemotePort.Text) Then
+            TitleList1.RemoteServer.StreamError(Nothing, Nothing, "Bad Port Number")
+        ElseIf Not (TitleList1.RemoteServer.OpenConnection(RemoteIPAddress.Text, CInt(RemotePort.Text), RemotePswd.Text) Is Nothing) Then
             ' We connected so run useful things
             TitleList1.RemoteServer.BitRate = CInt(Val(TBitRate.Text))
             ' CInt(True) is -1 in Visual Basic, so the public flag is sent as -1 or 0.
@@ -66,9 +68,9 @@ Public Class VideoMixer
 
     Private Sub TextBox1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox1.TextChanged
         If IsNumeric(TextBox1.Text) AndAlso CDbl(TextBox1.Text) > 0 Then
-            ' Minutes from TextBox1 are scaled by 100000, so the default "1" gives an interval of
-            ' 100000 ms. The guard keeps non-numeric or non-positive text from reaching the timer.
-            TimKeeper.Interval = CInt(Val(CDbl(TextBox1.Text) * 100000))
+            ' Minutes from TextBox1 are scaled by 60000, so the default "1" gives an interval of
+            ' 60000 ms. The guard keeps non-numeric or non-positive text from reaching the timer.
+            TimKeeper.Interval = CInt(Val(CDbl(TextBox1.Text) * 60000))
         End If
     End Sub
 
@@ -76,7 +78,7 @@ Public Class VideoMixer
         If IsNumeric(TextBox1.Text) AndAlso CDbl(TextBox1.Text) > 0 Then
             ' The interval is refreshed before the timer is enabled, so it starts with whatever
             ' TextBox1 holds now.
-            TimKeeper.Interval = CInt(Val(CDbl(TextBox1.Text) * 100000))
+            TimKeeper.Interval = CInt(Val(CDbl(TextBox1.Text) * 60000))
         End If
         TimKeeper.Enabled = CheckBox2.Checked
     End Sub
@@ -176,6 +178,7 @@ Public Class VideoMixer
 
 
     Private Sub Status_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Status.Tick
+        Dim OldIcon As Icon = MixerNotifyicon.Icon
 
         If (TitleList1.State = 1) Then
             ' Cycles i through 1 to 4 to pick the next tray icon frame. The first tick after start
@@ -194,6 +197,8 @@ Public Class VideoMixer
             ' In any other state the tray shows the form's own icon.
             MixerNotifyicon.Icon = Me.Icon
         End If
+        ' A replaced frame is disposed; the form's own icon is kept.
+        If OldIcon IsNot Me.Icon AndAlso OldIcon IsNot MixerNotifyicon.Icon Then OldIcon.Dispose()
 
     End Sub
 

@@ -160,13 +160,19 @@ Public Class TitleList
         Private Sub MNUPlay_DrawItem(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DrawItemEventArgs) Handles MNUPlay.DrawItem
             ' Icon(Type, name) reads an embedded resource scoped to this type's namespace, so the
             ' .ico files must be embedded there.
-            e.Graphics.DrawIcon(New Icon(Me.GetType, "Play.ico"), e.Bounds.Left, e.Bounds.Top)
+            Using Ico As New Icon(Me.GetType, "Play.ico")
+                e.Graphics.DrawIcon(Ico, e.Bounds.Left, e.Bounds.Top)
+            End Using
         End Sub
         Private Sub MNUPause_DrawItem(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DrawItemEventArgs) Handles MNUPause.DrawItem
-            e.Graphics.DrawIcon(New Icon(Me.GetType, "Pause.ico"), e.Bounds.Left, e.Bounds.Top)
+            Using Ico As New Icon(Me.GetType, "Pause.ico")
+                e.Graphics.DrawIcon(Ico, e.Bounds.Left, e.Bounds.Top)
+            End Using
         End Sub
         Private Sub MNUStop_DrawItem(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DrawItemEventArgs) Handles MNUStop.DrawItem
-            e.Graphics.DrawIcon(New Icon(Me.GetType, "Stop.ico"), e.Bounds.Left, e.Bounds.Top)
+            Using Ico As New Icon(Me.GetType, "Stop.ico")
+                e.Graphics.DrawIcon(Ico, e.Bounds.Left, e.Bounds.Top)
+            End Using
         End Sub
         Private Sub CurrentState_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CurrentState.Click
             ' Opens the menu at the icon's bottom-right corner, since the icon is 16x16.
@@ -189,12 +195,15 @@ Public Class TitleList
         End Sub
         Public Sub VidPlay()
             ' In play-next mode with selected-only on, an unchecked non-commercial item is skipped
-            ' by acting as if it had ended, which hands on to the next item.
+            ' by acting as if it had ended, which hands on to the next item. Where no row is checked
+            ' or a commercial, nothing would stop the skipping, so nothing plays.
             If Parent.PlayNext = True Then
                 If Parent.PlaySelectedOnly = True Then
                     If Comercial.Checked = False Then
                         If Check.Checked = False Then
-                            vid_VideoEnded()
+                            For Each itm As ListItem In Parent.List.Items
+                                If itm.Check.Checked Or itm.Comercial.Checked Then vid_VideoEnded() : Exit Sub
+                            Next
                             Exit Sub
                         End If
                     End If
@@ -297,11 +306,14 @@ Public Class TitleList
             ' KBPS.
             BitDsp.Text = "Bandwith: " & Convert.ToSingle((vid.BufferSize * 8) / (vid.Sleep / 1000) / 1000) & " KBPS"
             BitDsp.Refresh()
+            Dim OldImage As Image = CurrentState.Image
             Select Case vid.State
                 Case VidState.Paused : CurrentState.Image = New Icon(Me.GetType, "Pause.ico").ToBitmap
                 Case VidState.Playing : CurrentState.Image = New Icon(Me.GetType, "Play.ico").ToBitmap
                 Case VidState.Stoped : CurrentState.Image = New Icon(Me.GetType, "Stop.ico").ToBitmap
             End Select
+            ' The replaced state image is disposed.
+            If OldImage IsNot Nothing Then OldImage.Dispose()
         End Sub
         Private Sub vid_Refresh() Handles vid.Refresh
             ' Maximum is set first so a position up to the new total is accepted; ProgressBar

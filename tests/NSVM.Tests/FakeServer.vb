@@ -5,21 +5,58 @@ Imports System.Threading
 
 ''' <summary>
 ''' Plays the streaming server on loopback: takes one source, answers its password line with
-''' "OK2" and CR, and keeps every byte that follows.
+''' "OK2" and CR, and keeps every byte that follows. The port below it takes title requests.
 ''' </summary>
 Public Class FakeServer
     Implements IDisposable
-    Private Listener As New TcpListener(IPAddress.Loopback, 0)
+    Private Listener As TcpListener
+    Private Admin As TcpListener
+    Private AdminText As New StringBuilder
     Private Client As TcpClient
     Private Data As New List(Of Byte)
     Public Password As String
 
     Public Sub New()
-        Listener.Start()
-        Dim t As New Thread(AddressOf Serve)
-        t.IsBackground = True
-        t.Start()
+        Do
+            Listener = New TcpListener(IPAddress.Loopback, 0)
+            Listener.Start()
+            Try
+                Admin = New TcpListener(IPAddress.Loopback, Port - 1)
+                Admin.Start()
+                Exit Do
+            Catch e As SocketException
+                Listener.Stop()
+            End Try
+        Loop
+        For Each work As ThreadStart In New ThreadStart() {AddressOf Serve, AddressOf ServeAdmin}
+            Dim t As New Thread(work)
+            t.IsBackground = True
+            t.Start()
+        Next
     End Sub
+
+    Private Sub ServeAdmin()
+        Try
+            Do
+                Using c As TcpClient = Admin.AcceptTcpClient()
+                    Dim request As String = New IO.StreamReader(c.GetStream(), Encoding.ASCII).ReadToEnd()
+                    SyncLock AdminText
+                        AdminText.Append(request)
+                    End SyncLock
+                End Using
+            Loop
+        Catch
+        End Try
+    End Sub
+
+    ''' <summary>The title requests received so far.</summary>
+    Public ReadOnly Property Requests As String
+        Get
+            SyncLock AdminText
+                Return AdminText.ToString()
+            End SyncLock
+        End Get
+    End Property
 
     Public ReadOnly Property Port As Integer
         Get
@@ -98,6 +135,7 @@ Public Class FakeServer
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Listener.Stop()
+        Admin.Stop()
         If Client IsNot Nothing Then Client.Close()
     End Sub
 End Class

@@ -90,6 +90,12 @@ Public Class ListTests
             Thread.Sleep(200)
             Assert.Equal({"Connection Successfull", "Message: Error Processing Stream From File  /no/first.nsv Reason: File Does Not Exist"}, messages)
         End Using
+
+        ' No row checked or a commercial: the passing over ends, and nothing plays.
+        list.List.Items(0).Check.Checked = False
+        list.List.Items(1).Check.Checked = False
+        list.List.Items(2).VidPlay()
+        Assert.Equal(2, messages.Count)
         form.Close()
     End Sub
 
@@ -131,12 +137,12 @@ Public Class ListTests
         form.Show()
         form.TextBox1.Text = "2"
         form.CheckBox2.Checked = True
-        Assert.Equal(200000, form.TimKeeper.Interval)
+        Assert.Equal(120000, form.TimKeeper.Interval)
         Assert.True(form.TimKeeper.Enabled)
         form.TextBox1.Text = "soon"
         form.TextBox1.Text = "-1"
         form.TextBox1.Text = "0"
-        Assert.Equal(200000, form.TimKeeper.Interval)
+        Assert.Equal(120000, form.TimKeeper.Interval)
         form.CheckBox2.Checked = False
         Assert.False(form.TimKeeper.Enabled)
         form.Close()

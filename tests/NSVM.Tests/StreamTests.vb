@@ -13,6 +13,10 @@ Public Class StreamTests
             form.TBitRate.Text = "96 kbps"
             form.TGenre.Text = "Comedy"
             form.CPublic.Checked = True
+            form.RemotePort.Text = ""
+            form.BConnect.PerformClick()
+            Assert.Equal("Message: Bad Port Number", form.LStatus.Text)
+            form.RemotePort.Text = CStr(server.Port)
             form.BConnect.PerformClick()
             Assert.Equal("Connection Successfull", form.LStatus.Text)
             Assert.Equal("changeme", server.Password)
@@ -37,9 +41,11 @@ Public Class StreamTests
     End Sub
 
     <Fact>
-    Public Sub RowStreamsTitleFillerMarkerAndWholeChunksThenEnds()
+    Public Sub RowStreamsTitleFillerMarkerAndWholeFileThenEnds()
         Dim path As String = FakeServer.MakeFile("two chunks.nsv", 25000)
         Dim list As New TitleList
+        Dim messages As New List(Of String)
+        AddHandler list.RemoteMessage, Sub(m) messages.Add(m)
         Using server As New FakeServer
             list.RemoteServer.OpenConnection("127.0.0.1", server.Port, "pa ss")
             list.AddItem("x", "BufferSize=`10000` Interval=`10` FileName=`" & path & "`")
@@ -50,11 +56,34 @@ Public Class StreamTests
             Assert.Equal(0, list.State)
             Dim expected As New List(Of Byte)
             expected.AddRange(New Byte(9) {})
-            expected.AddRange(Encoding.ASCII.GetBytes("GET /admin.cgi?pass=pa%20ss&mode=updinfo&song=" &
-                Uri.EscapeDataString(path).Replace(".nsv", "") & " HTTP/1.1" & vbCrLf & "User-agent:Mozilla" & vbCrLf & vbCrLf))
             expected.AddRange(Encoding.ASCII.GetBytes("   |  -=NSVM VideoMixer=-  |   Stream    |   "))
-            expected.AddRange(File.ReadAllBytes(path).Take(20000))
+            expected.AddRange(File.ReadAllBytes(path))
             Assert.Equal(expected.ToArray(), server.Received())
+            Dim sent As Integer = server.Count
+            Assert.Equal("GET /admin.cgi?pass=pa%20ss&mode=updinfo&song=" & Uri.EscapeDataString(path).Replace(".nsv", "") &
+                         " HTTP/1.1" & vbCrLf & "User-agent:Mozilla" & vbCrLf & vbCrLf, server.Requests)
+
+            ' The file is gone when the row is played again: that is reported, and only the filler goes out.
+            File.Delete(path)
+            row.VidPlay()
+            Thread.Sleep(200)
+            Assert.Equal(sent + 10, server.Count)
+            Assert.Equal("Message: Error Processing Stream From File  " & path & " Reason: File Does Not Exist", messages.Last())
+        End Using
+
+        ' The server goes away while a row streams: that is reported, and the row does not end as if played.
+        Dim dropped As String = FakeServer.MakeFile("dropped.nsv", 400000)
+        list = New TitleList
+        AddHandler list.RemoteMessage, Sub(m) messages.Add(m)
+        Using server As New FakeServer
+            list.RemoteServer.OpenConnection("127.0.0.1", server.Port, "changeme")
+            list.AddItem("x", "BufferSize=`500` Interval=`10` FileName=`" & dropped & "`")
+            list.List.Items(0).VidPlay()
+            FakeServer.WaitUntil(Function() server.Count > 0)
+            server.Dispose()
+            FakeServer.WaitUntil(Function() messages.Last().EndsWith("Lost"))
+            Assert.Equal("Message: Error Processing Stream From File  " & dropped & " Reason: Connection Lost", messages.Last())
+            Assert.Equal(1, list.State)
         End Using
         list.ShutDown()
     End Sub
@@ -86,7 +115,11 @@ Public Class StreamTests
             Assert.Equal(path, video.File)
             Assert.Equal(VidState.Playing, video.State)
             Dim marker As String = "   |  -=NSVM VideoMixer=-  |   Stream    |   "
-            Assert.Equal(marker.Length + 20000, server.Received(800).Length)
+            Assert.Equal(marker.Length + 25000, server.Received(800).Length)
+            FakeServer.WaitUntil(Function() video.State = VidState.Stoped)
+            Thread.Sleep(100)
+            video.Pause()
+            Assert.Equal(VidState.Stoped, video.State)
         End Using
         net.Dispose()
     End Sub
