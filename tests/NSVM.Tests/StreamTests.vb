@@ -73,6 +73,7 @@ Public Class StreamTests
 
         ' The server goes away while a row streams: that is reported, and the row does not end as if played.
         Dim dropped As String = FakeServer.MakeFile("dropped.nsv", 400000)
+        list.ShutDown()
         list = New TitleList
         AddHandler list.RemoteMessage, Sub(m) messages.Add(m)
         Using server As New FakeServer
