@@ -72,7 +72,7 @@ Public Class IVideo
         ' A suspended thread must be resumed before Abort can stop it. The short sleep lets it run
         ' first.
         If State = VidState.Paused Then MyThread.Resume()
-        Thread.CurrentThread.Sleep(100)
+        Thread.Sleep(100)
         MyThread.Abort()
         FileStream.Close()
         State = VidState.Stoped
@@ -88,7 +88,7 @@ Public Class IVideo
                 pStream.Write(Chunk, 0, Chunk.Length)
                 ' Refresh and VideoEnded fire on the streaming thread, not the UI thread.
                 RaiseEvent Refresh()
-                Thread.CurrentThread.Sleep(Sleep)
+                Thread.Sleep(Sleep)
                 CurrentPos += BufferSize
             Catch e As IOException
                 ' The connection is lost: it is reported, and the video stops without the end that

@@ -97,7 +97,7 @@ Public Class NetStream
     Public Sub StreamNull(ByVal Len As Integer)
         If pStream Is Nothing Then Exit Sub
         If pStream.CanWrite Then
-            Dim nbyte() As Byte = System.Text.ASCIIEncoding.ASCII.GetBytes(New String(CChar(DBNull.Value.ToString), Len))
+            Dim nbyte() As Byte = System.Text.ASCIIEncoding.ASCII.GetBytes(New String(vbNullChar, Len))
             Try
                 pStream.Write(nbyte, 0, nbyte.Length)
             Catch e As Exception
@@ -120,7 +120,7 @@ Public Class NetStream
                 RaiseEvent ConnectionChanged(System.Text.ASCIIEncoding.ASCII.GetString(rdbyte, 0, Count))
             End If
 OverChecking:
-            Thread.CurrentThread.Sleep(1000)
+            Thread.Sleep(1000)
         End While
     End Sub
     Public Sub New()

@@ -1,4 +1,3 @@
-Imports NSVC
 Imports System.IO
 
 
@@ -42,7 +41,7 @@ Public Class VideoMixer
 
     Private Sub BAdd_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BAdd.Click
         ' A new item gets BufferSize 10000 and Interval 250 as backtick-quoted key=value pairs.
-        TitleList1.AddItem("(New Video)", "BufferSize=`" & CStr(10000) & "` Interval=`" & CStr(250) & "`")
+        TitleList1.AddItem("(New Video)", "BufferSize=`10000` Interval=`250`")
     End Sub
 
     Private Sub BConnect_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BConnect.Click
@@ -70,7 +69,7 @@ Public Class VideoMixer
         If IsNumeric(TextBox1.Text) AndAlso CDbl(TextBox1.Text) > 0 Then
             ' Minutes from TextBox1 are scaled by 60000, so the default "1" gives an interval of
             ' 60000 ms. The guard keeps non-numeric or non-positive text from reaching the timer.
-            TimKeeper.Interval = CInt(Val(CDbl(TextBox1.Text) * 60000))
+            TimKeeper.Interval = CInt(CDbl(TextBox1.Text) * 60000)
         End If
     End Sub
 
@@ -78,7 +77,7 @@ Public Class VideoMixer
         If IsNumeric(TextBox1.Text) AndAlso CDbl(TextBox1.Text) > 0 Then
             ' The interval is refreshed before the timer is enabled, so it starts with whatever
             ' TextBox1 holds now.
-            TimKeeper.Interval = CInt(Val(CDbl(TextBox1.Text) * 60000))
+            TimKeeper.Interval = CInt(CDbl(TextBox1.Text) * 60000)
         End If
         TimKeeper.Enabled = CheckBox2.Checked
     End Sub

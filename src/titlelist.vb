@@ -105,7 +105,7 @@ Public Class TitleList
             BitDsp.Width = 140
             BitDsp.BackColor = Color.Transparent
             BitDsp.ForeColor = Color.Black
-            Parent.TitleToolTip.SetToolTip(BitDsp, "Bitrate to brodcast at determined by" & Chr(13) & Chr(10) & "Size and Interval, Changes in realtime, try to set to data rate of file.")
+            Parent.TitleToolTip.SetToolTip(BitDsp, "Bitrate to brodcast at determined by" & vbCrLf & "Size and Interval, Changes in realtime, try to set to data rate of file.")
             BitRateControlBuffer.Left = 265
             BitRateControlBuffer.Height = 32
             BitRateControlBuffer.Width = 16
