@@ -62,12 +62,12 @@ Public Class IVideo
         MyThread.Suspend()
         State = VidState.Paused
     End Function
-    Public Function Reseme()
+    Public Function [Resume]()
         If MyThread Is Nothing Then Exit Function
         MyThread.Resume()
         State = VidState.Playing
     End Function
-    Public Function x()
+    Public Function [Stop]()
         If MyThread Is Nothing Then Exit Function
         ' A suspended thread must be resumed before Abort can stop it. The short sleep lets it run
         ' first.

@@ -180,17 +180,17 @@ Public Class VideoMixer
         Dim OldIcon As Icon = MixerNotifyicon.Icon
 
         If (TitleList1.State = 1) Then
-            ' Cycles i through 1 to 4 to pick the next tray icon frame. The first tick after start
+            ' Cycles the frame number through 1 to 4 to pick the next tray icon. The first tick after start
             ' gives 1.
-            i = i + 1
-            If i > 4 Then
-                i = 1
+            TrayFrame = TrayFrame + 1
+            If TrayFrame > 4 Then
+                TrayFrame = 1
             End If
 
 
             ' Loads the embedded resources T1.ico to T4.ico. With the 2000 ms Status interval, the
             ' frame changes every 2 seconds while State is 1.
-            MixerNotifyicon.Icon = New Icon(Me.GetType(), "T" + CStr(i) + ".ico")
+            MixerNotifyicon.Icon = New Icon(Me.GetType(), "T" + CStr(TrayFrame) + ".ico")
 
         Else
             ' In any other state the tray shows the form's own icon.
@@ -202,5 +202,5 @@ Public Class VideoMixer
     End Sub
 
 
-    Dim i As Integer
+    Dim TrayFrame As Integer
 End Class

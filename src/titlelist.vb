@@ -221,7 +221,7 @@ Public Class TitleList
             If vid.State = VidState.Paused Then
                 PauseOthers()
                 Parent.RemoteServer.ChangeTitle(Title.Text, Parent.RemoteServer.Pswd)
-                vid.Reseme()
+                vid.Resume()
                 Prevous = Parent.CurrentlyPlaying
                 Parent.CurrentlyPlaying = Me
                 Parent.State = 1
@@ -249,7 +249,7 @@ Public Class TitleList
         ''' other items are doing.
         ''' </summary>
         Public Sub VidStop()
-            vid.x()
+            vid.Stop()
             UpdateBuffer()
             Parent.State = 0
         End Sub
@@ -343,7 +343,7 @@ Public Class TitleList
         End Function
         ''' <summary>
         ''' Splitting on both ` and = makes tokens run key, value, blank; a key token is remembered
-        ''' in tmp and the next non-blank token is its value. Values must not contain ` or = and
+        ''' in Key and the next non-blank token is its value. Values must not contain ` or = and
         ''' must not equal a key name.
         ''' </summary>
         Public Function FromString(ByVal Prams As String)
@@ -352,40 +352,40 @@ Public Class TitleList
             Dim vals As String()
             vals = Prams.Split(sepers)
             Dim item As String
-            Dim tmp As String
-            Dim tmp2 As String
+            Dim Key As String
+            Dim Token As String
             For Each item In vals
-                tmp2 = UCase(item).Trim
-                If tmp2 = "CHECKED" Then
-                    tmp = item
-                ElseIf tmp2 = "C" Then
-                    tmp = item
-                ElseIf tmp2 = "BUFFERSIZE" Then
-                    tmp = item
-                ElseIf tmp2 = "INTERVAL" Then
-                    tmp = item
-                ElseIf tmp2 = "FILENAME" Then
-                    tmp = item
+                Token = UCase(item).Trim
+                If Token = "CHECKED" Then
+                    Key = item
+                ElseIf Token = "C" Then
+                    Key = item
+                ElseIf Token = "BUFFERSIZE" Then
+                    Key = item
+                ElseIf Token = "INTERVAL" Then
+                    Key = item
+                ElseIf Token = "FILENAME" Then
+                    Key = item
                 Else
-                    If tmp2 <> "" Then
+                    If Token <> "" Then
                         ' Values go through the controls, so ValueChanged pushes them into vid; a
                         ' number outside a control's range throws.
-                        Select Case UCase(tmp).Trim
+                        Select Case UCase(Key).Trim
                             Case "CHECKED"
                                 Check.Checked = CBool(item)
-                                tmp = ""
+                                Key = ""
                             Case "FILENAME"
                                 Title.Text = item
-                                tmp = ""
+                                Key = ""
                             Case "C"
                                 Comercial.Checked = CBool(item)
-                                tmp = ""
+                                Key = ""
                             Case "BUFFERSIZE"
                                 BitRateControlBuffer.Value = CDec(item)
-                                tmp = ""
+                                Key = ""
                             Case "INTERVAL"
                                 BitRateControlInterval.Value = CDec(item)
-                                tmp = ""
+                                Key = ""
                         End Select
                     End If
                 End If
@@ -512,18 +512,18 @@ Public Class TitleList
     ''' Appends to the current items rather than replacing them.
     ''' </summary>
     Public Function LoadList(ByVal FileName As String)
-        Dim strmw As New StreamReader(FileName)
-        Dim tmpS As String
+        Dim strmr As New StreamReader(FileName)
+        Dim TextLine As String
         ' StreamReader buffers ahead, so Position is not the read point; the Nothing check below
         ' is what ends the loop.
-        Do Until strmw.BaseStream.Position > strmw.BaseStream.Length
-            tmpS = strmw.ReadLine
-            If tmpS Is Nothing Then
+        Do Until strmr.BaseStream.Position > strmr.BaseStream.Length
+            TextLine = strmr.ReadLine
+            If TextLine Is Nothing Then
                 Exit Do
             End If
-            AddItem("New", tmpS)
+            AddItem("New", TextLine)
         Loop
-        strmw.Close()
+        strmr.Close()
     End Function
 
     Private Sub RemoteServer_ConnectionChanged(ByVal Status As String) Handles RemoteServer.ConnectionChanged
