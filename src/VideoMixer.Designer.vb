@@ -19,7 +19,7 @@ Partial Class VideoMixer
     'Do not modify it using the code editor.
     Friend WithEvents TitleList1 As TitleList
     Friend WithEvents BAdd As System.Windows.Forms.Button
-    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Friend WithEvents GRemoteServer As System.Windows.Forms.GroupBox
     Friend WithEvents RemoteIPAddress As System.Windows.Forms.TextBox
     Friend WithEvents RemotePort As System.Windows.Forms.TextBox
     Friend WithEvents LURL As System.Windows.Forms.Label
@@ -31,9 +31,9 @@ Partial Class VideoMixer
     Friend WithEvents BDelete As System.Windows.Forms.Button
     Friend WithEvents TimKeeper As System.Windows.Forms.Timer
     Friend WithEvents SelectLoopFiles As System.Windows.Forms.CheckBox
-    Friend WithEvents CheckBox1 As System.Windows.Forms.CheckBox
-    Friend WithEvents TextBox1 As System.Windows.Forms.TextBox
-    Friend WithEvents CheckBox2 As System.Windows.Forms.CheckBox
+    Friend WithEvents CPlayCheckedOnly As System.Windows.Forms.CheckBox
+    Friend WithEvents TComercialMinutes As System.Windows.Forms.TextBox
+    Friend WithEvents CAutoComercial As System.Windows.Forms.CheckBox
     Friend WithEvents GVid As System.Windows.Forms.GroupBox
     Friend WithEvents LImportList As System.Windows.Forms.LinkLabel
     Friend WithEvents BManualComercial As System.Windows.Forms.Button
@@ -68,7 +68,7 @@ Partial Class VideoMixer
         Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(VideoMixer))
         Me.TitleList1 = New TitleList
         Me.BAdd = New System.Windows.Forms.Button
-        Me.GroupBox1 = New System.Windows.Forms.GroupBox
+        Me.GRemoteServer = New System.Windows.Forms.GroupBox
         Me.RemoteIPAddress = New System.Windows.Forms.TextBox
         Me.RemotePswd = New System.Windows.Forms.TextBox
         Me.BConnect = New System.Windows.Forms.Button
@@ -78,10 +78,10 @@ Partial Class VideoMixer
         Me.RemotePort = New System.Windows.Forms.TextBox
         Me.GCommands = New System.Windows.Forms.GroupBox
         Me.CShowMeta = New System.Windows.Forms.CheckBox
-        Me.TextBox1 = New System.Windows.Forms.TextBox
+        Me.TComercialMinutes = New System.Windows.Forms.TextBox
         Me.BManualComercial = New System.Windows.Forms.Button
-        Me.CheckBox2 = New System.Windows.Forms.CheckBox
-        Me.CheckBox1 = New System.Windows.Forms.CheckBox
+        Me.CAutoComercial = New System.Windows.Forms.CheckBox
+        Me.CPlayCheckedOnly = New System.Windows.Forms.CheckBox
         Me.SelectLoopFiles = New System.Windows.Forms.CheckBox
         Me.BDelete = New System.Windows.Forms.Button
         Me.TimKeeper = New System.Windows.Forms.Timer(Me.components)
@@ -111,7 +111,7 @@ Partial Class VideoMixer
         Me.MixerToolTip = New System.Windows.Forms.ToolTip(Me.components)
         Me.MixerNotifyicon = New System.Windows.Forms.NotifyIcon(Me.components)
         Me.Status = New System.Windows.Forms.Timer(Me.components)
-        Me.GroupBox1.SuspendLayout()
+        Me.GRemoteServer.SuspendLayout()
         Me.GCommands.SuspendLayout()
         Me.GVid.SuspendLayout()
         Me.GChannelOptions.SuspendLayout()
@@ -133,21 +133,21 @@ Partial Class VideoMixer
         Me.BAdd.Text = "Add Item"
         Me.MixerToolTip.SetToolTip(Me.BAdd, "Add a new stream to the list")
         '
-        'GroupBox1
+        'GRemoteServer
         '
-        Me.GroupBox1.Controls.Add(Me.RemoteIPAddress)
-        Me.GroupBox1.Controls.Add(Me.RemotePswd)
-        Me.GroupBox1.Controls.Add(Me.BConnect)
-        Me.GroupBox1.Controls.Add(Me.LStatus)
-        Me.GroupBox1.Controls.Add(Me.Lcolin)
-        Me.GroupBox1.Controls.Add(Me.LURL)
-        Me.GroupBox1.Controls.Add(Me.RemotePort)
-        Me.GroupBox1.Location = New System.Drawing.Point(8, 8)
-        Me.GroupBox1.Name = "GroupBox1"
-        Me.GroupBox1.Size = New System.Drawing.Size(512, 48)
-        Me.GroupBox1.TabIndex = 2
-        Me.GroupBox1.TabStop = False
-        Me.GroupBox1.Text = "Remote Server"
+        Me.GRemoteServer.Controls.Add(Me.RemoteIPAddress)
+        Me.GRemoteServer.Controls.Add(Me.RemotePswd)
+        Me.GRemoteServer.Controls.Add(Me.BConnect)
+        Me.GRemoteServer.Controls.Add(Me.LStatus)
+        Me.GRemoteServer.Controls.Add(Me.Lcolin)
+        Me.GRemoteServer.Controls.Add(Me.LURL)
+        Me.GRemoteServer.Controls.Add(Me.RemotePort)
+        Me.GRemoteServer.Location = New System.Drawing.Point(8, 8)
+        Me.GRemoteServer.Name = "GRemoteServer"
+        Me.GRemoteServer.Size = New System.Drawing.Size(512, 48)
+        Me.GRemoteServer.TabIndex = 2
+        Me.GRemoteServer.TabStop = False
+        Me.GRemoteServer.Text = "Remote Server"
         '
         'RemoteIPAddress
         '
@@ -221,10 +221,10 @@ Partial Class VideoMixer
         'GCommands
         '
         Me.GCommands.Controls.Add(Me.CShowMeta)
-        Me.GCommands.Controls.Add(Me.TextBox1)
+        Me.GCommands.Controls.Add(Me.TComercialMinutes)
         Me.GCommands.Controls.Add(Me.BManualComercial)
-        Me.GCommands.Controls.Add(Me.CheckBox2)
-        Me.GCommands.Controls.Add(Me.CheckBox1)
+        Me.GCommands.Controls.Add(Me.CAutoComercial)
+        Me.GCommands.Controls.Add(Me.CPlayCheckedOnly)
         Me.GCommands.Controls.Add(Me.SelectLoopFiles)
         Me.GCommands.Controls.Add(Me.BDelete)
         Me.GCommands.Controls.Add(Me.BAdd)
@@ -244,13 +244,13 @@ Partial Class VideoMixer
         Me.CShowMeta.Text = "Show Channel Info"
         Me.MixerToolTip.SetToolTip(Me.CShowMeta, "Click to display and edit channel info ")
         '
-        'TextBox1
+        'TComercialMinutes
         '
-        Me.TextBox1.Location = New System.Drawing.Point(432, 48)
-        Me.TextBox1.Name = "TextBox1"
-        Me.TextBox1.Size = New System.Drawing.Size(24, 22)
-        Me.TextBox1.TabIndex = 5
-        Me.TextBox1.Text = "1"
+        Me.TComercialMinutes.Location = New System.Drawing.Point(432, 48)
+        Me.TComercialMinutes.Name = "TComercialMinutes"
+        Me.TComercialMinutes.Size = New System.Drawing.Size(24, 22)
+        Me.TComercialMinutes.TabIndex = 5
+        Me.TComercialMinutes.Text = "1"
         '
         'BManualComercial
         '
@@ -261,23 +261,23 @@ Partial Class VideoMixer
         Me.BManualComercial.Text = "Manual Comercial"
         Me.MixerToolTip.SetToolTip(Me.BManualComercial, "Interupt broadcast for a comercial now")
         '
-        'CheckBox2
+        'CAutoComercial
         '
-        Me.CheckBox2.Location = New System.Drawing.Point(272, 48)
-        Me.CheckBox2.Name = "CheckBox2"
-        Me.CheckBox2.Size = New System.Drawing.Size(232, 16)
-        Me.CheckBox2.TabIndex = 6
-        Me.CheckBox2.Text = "Auto Comercial  Every            Min  "
-        Me.MixerToolTip.SetToolTip(Me.CheckBox2, "Automaticly interrups a broadcast every _ Min for a comercial ")
+        Me.CAutoComercial.Location = New System.Drawing.Point(272, 48)
+        Me.CAutoComercial.Name = "CAutoComercial"
+        Me.CAutoComercial.Size = New System.Drawing.Size(232, 16)
+        Me.CAutoComercial.TabIndex = 6
+        Me.CAutoComercial.Text = "Auto Comercial  Every            Min  "
+        Me.MixerToolTip.SetToolTip(Me.CAutoComercial, "Automaticly interrups a broadcast every _ Min for a comercial ")
         '
-        'CheckBox1
+        'CPlayCheckedOnly
         '
-        Me.CheckBox1.Location = New System.Drawing.Point(368, 24)
-        Me.CheckBox1.Name = "CheckBox1"
-        Me.CheckBox1.Size = New System.Drawing.Size(128, 16)
-        Me.CheckBox1.TabIndex = 4
-        Me.CheckBox1.Text = "Play Checked Only"
-        Me.MixerToolTip.SetToolTip(Me.CheckBox1, "Play only checked videos")
+        Me.CPlayCheckedOnly.Location = New System.Drawing.Point(368, 24)
+        Me.CPlayCheckedOnly.Name = "CPlayCheckedOnly"
+        Me.CPlayCheckedOnly.Size = New System.Drawing.Size(128, 16)
+        Me.CPlayCheckedOnly.TabIndex = 4
+        Me.CPlayCheckedOnly.Text = "Play Checked Only"
+        Me.MixerToolTip.SetToolTip(Me.CPlayCheckedOnly, "Play only checked videos")
         '
         'SelectLoopFiles
         '
@@ -540,7 +540,7 @@ Partial Class VideoMixer
         Me.Controls.Add(Me.GChannelOptions)
         Me.Controls.Add(Me.GVid)
         Me.Controls.Add(Me.GCommands)
-        Me.Controls.Add(Me.GroupBox1)
+        Me.Controls.Add(Me.GRemoteServer)
         Me.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.Fixed3D
         Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
@@ -549,7 +549,7 @@ Partial Class VideoMixer
         Me.Name = "VideoMixer"
         Me.ShowInTaskbar = False
         Me.Text = "VideoMixer"
-        Me.GroupBox1.ResumeLayout(False)
+        Me.GRemoteServer.ResumeLayout(False)
         Me.GCommands.ResumeLayout(False)
         Me.GVid.ResumeLayout(False)
         Me.GChannelOptions.ResumeLayout(False)

@@ -65,21 +65,21 @@ Public Class VideoMixer
         TitleList1.PlayCheckedComercialObj()
     End Sub
 
-    Private Sub TextBox1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox1.TextChanged
-        If IsNumeric(TextBox1.Text) AndAlso CDbl(TextBox1.Text) > 0 Then
-            ' Minutes from TextBox1 are scaled by 60000, so the default "1" gives an interval of
+    Private Sub TComercialMinutes_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TComercialMinutes.TextChanged
+        If IsNumeric(TComercialMinutes.Text) AndAlso CDbl(TComercialMinutes.Text) > 0 Then
+            ' The minutes are scaled by 60000, so the default "1" gives an interval of
             ' 60000 ms. The guard keeps non-numeric or non-positive text from reaching the timer.
-            TimKeeper.Interval = CInt(CDbl(TextBox1.Text) * 60000)
+            TimKeeper.Interval = CInt(CDbl(TComercialMinutes.Text) * 60000)
         End If
     End Sub
 
-    Private Sub CheckBox2_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox2.CheckedChanged
-        If IsNumeric(TextBox1.Text) AndAlso CDbl(TextBox1.Text) > 0 Then
+    Private Sub CAutoComercial_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CAutoComercial.CheckedChanged
+        If IsNumeric(TComercialMinutes.Text) AndAlso CDbl(TComercialMinutes.Text) > 0 Then
             ' The interval is refreshed before the timer is enabled, so it starts with whatever
-            ' TextBox1 holds now.
-            TimKeeper.Interval = CInt(CDbl(TextBox1.Text) * 60000)
+            ' TComercialMinutes holds now.
+            TimKeeper.Interval = CInt(CDbl(TComercialMinutes.Text) * 60000)
         End If
-        TimKeeper.Enabled = CheckBox2.Checked
+        TimKeeper.Enabled = CAutoComercial.Checked
     End Sub
 
     Private Sub ManualComercial(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BManualComercial.Click
@@ -90,8 +90,8 @@ Public Class VideoMixer
         TitleList1.PlayNext = SelectLoopFiles.Checked
     End Sub
 
-    Private Sub CheckBox1_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CheckBox1.CheckedChanged
-        TitleList1.PlaySelectedOnly = CheckBox1.Checked
+    Private Sub CPlayCheckedOnly_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CPlayCheckedOnly.CheckedChanged
+        TitleList1.PlaySelectedOnly = CPlayCheckedOnly.Checked
     End Sub
 
     Private Sub VideoMixer_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing

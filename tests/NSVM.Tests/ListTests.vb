@@ -135,15 +135,15 @@ Public Class ListTests
     Public Sub AutoCommercialTimerFollowsMinutesAndCheckBox()
         Dim form As New VideoMixer
         form.Show()
-        form.TextBox1.Text = "2"
-        form.CheckBox2.Checked = True
+        form.TComercialMinutes.Text = "2"
+        form.CAutoComercial.Checked = True
         Assert.Equal(120000, form.TimKeeper.Interval)
         Assert.True(form.TimKeeper.Enabled)
-        form.TextBox1.Text = "soon"
-        form.TextBox1.Text = "-1"
-        form.TextBox1.Text = "0"
+        form.TComercialMinutes.Text = "soon"
+        form.TComercialMinutes.Text = "-1"
+        form.TComercialMinutes.Text = "0"
         Assert.Equal(120000, form.TimKeeper.Interval)
-        form.CheckBox2.Checked = False
+        form.CAutoComercial.Checked = False
         Assert.False(form.TimKeeper.Enabled)
         form.Close()
     End Sub
