@@ -474,19 +474,19 @@ Public Class TitleList
     ''' wraps to 1; a shrinking count wraps the same way.
     ''' </summary>
     Public Function PlayCheckedComercialObj()
-        Dim Ar As New Collection
+        Dim Comercials As New Collection
         Dim litm As ListItem
         For Each itm As ListItem In List.Items
             If itm.Comercial.Checked = True Then
-                Ar.Add(itm)
+                Comercials.Add(itm)
             End If
         Next
-        If Ar.Count > 0 Then
+        If Comercials.Count > 0 Then
             CCount += 1
-            If CCount > Ar.Count Then
+            If CCount > Comercials.Count Then
                 CCount = 1
             End If
-            litm = Ar.Item(CCount)
+            litm = Comercials.Item(CCount)
             litm.VidPlay()
         End If
     End Function
